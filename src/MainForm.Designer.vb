@@ -59,6 +59,7 @@ Partial Class MainForm
         '
         Me.TabPage6.Controls.Add(Me.Tab6_GrpArray(0))
         Me.TabPage6.Controls.Add(Me.Tab6_GrpArray(2))
+        Me.TabPage6.Controls.Add(Me.Tab6_GrpArray(5))
         Me.TabPage6.Controls.Add(Me.Tab6_GrpArray(1))
         Me.TabPage6.Name = "TabPage6"
         Me.TabPage6.Text = "Others"
@@ -98,33 +99,33 @@ Partial Class MainForm
         'Tab6_GrpArray(2) File Download
         '
         Me.Tab6_GrpArray(2).Controls.Add(Me.Text6)
-        Me.Tab6_GrpArray(2).Controls.Add(Me.Tab6_GrpArray(5))
         Me.Tab6_GrpArray(2).Controls.Add(Me.MainForm_ButtonsListTab6(1))
         Me.Tab6_GrpArray(2).Location = New Point(8, 96)
-        Me.Tab6_GrpArray(2).Size = New Size(440, 60)
+        Me.Tab6_GrpArray(2).Size = New Size(372, 60)
         Me.Tab6_GrpArray(2).Text = "File Download"
         '
         'Text6
         '
         Me.Text6.Location = New Point(12, 24)
         Me.Text6.Name = "Text6"
-        Me.Text6.Size = New Size(260, 20)
+        Me.Text6.Size = New Size(244, 20)
         '
         'Tab6_GrpArray(5) File Select (admin only)
         '
         Me.Tab6_GrpArray(5).Controls.Add(Me.MainForm_ButtonsListTab6(0))
-        Me.Tab6_GrpArray(5).Location = New Point(276, 12)
-        Me.Tab6_GrpArray(5).Size = New Size(48, 40)
+        Me.Tab6_GrpArray(5).Location = New Point(388, 96)
+        Me.Tab6_GrpArray(5).Size = New Size(60, 60)
+        Me.Tab6_GrpArray(5).Text = "Select"
         '
         'MainForm_ButtonsListTab6(0) File Select
         '
-        Me.MainForm_ButtonsListTab6(0).Location = New Point(6, 10)
-        Me.MainForm_ButtonsListTab6(0).Size = New Size(36, 24)
+        Me.MainForm_ButtonsListTab6(0).Location = New Point(10, 22)
+        Me.MainForm_ButtonsListTab6(0).Size = New Size(40, 25)
         Me.MainForm_ButtonsListTab6(0).Text = "..."
         '
         'MainForm_ButtonsListTab6(1) Download
         '
-        Me.MainForm_ButtonsListTab6(1).Location = New Point(330, 22)
+        Me.MainForm_ButtonsListTab6(1).Location = New Point(264, 22)
         Me.MainForm_ButtonsListTab6(1).Size = New Size(96, 25)
         Me.MainForm_ButtonsListTab6(1).Text = "Download"
         '
