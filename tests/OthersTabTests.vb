@@ -1,4 +1,3 @@
-Imports System.Reflection
 
 ''' <summary>
 ''' The Others tab on the default MainForm, against the stand-in printer library.
