@@ -1,4 +1,3 @@
-
 ''' <summary>
 ''' The Others tab on the default MainForm, against the stand-in printer library.
 ''' </summary>
