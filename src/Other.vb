@@ -256,7 +256,7 @@ Module Other
         err = CXCMD_TestUnitReady(giSlot, giScsi)
         ' This status is taken as diagnostic mode already being on. bDiagMode then stays False, so
         ' this routine never exits that mode, and success only tells the user to cycle power.
-        If err <> -16964864 Then '*** Not Diagnostic Mode ***
+        If err <> ERR_DIAGNOSTIC_MODE Then '*** Not Diagnostic Mode ***
             '*** Into Diagnostic Mode ***
             err = CXCMD_SendDiagnostic(giSlot, giScsi, 16, 4096, 0) '*** DIAG_PARENT_CODE_UPDATEFIRMWARE ***
             If err <> 0 Then
