@@ -214,7 +214,7 @@ Module Other
         ' This shows a negative result, or a positive one still left after the third attempt.
         If err <> 0 Then
             GetErrorMsg(err, sMsg)
-            MsgBox("It fails to start Test Print." & Chr(13) & "Details:" & sMsg, MsgBoxStyle.Exclamation, "XID8300i Status Monitor")
+            MsgBox("It fails to start Test Print." & Chr(13) & "Details:" & sMsg, MsgBoxStyle.Exclamation, STR_TITLE)
         End If
 
     End Sub
@@ -246,7 +246,7 @@ Module Other
         ' An empty path stops before any printer command, so diagnostic mode is never entered.
         If sFile = "" Then
             MsgBox("File is not specified.",
-                   MsgBoxStyle.Exclamation, "XID8300i Status Monitor")
+                   MsgBoxStyle.Exclamation, STR_TITLE)
             Exit Sub
         End If
 
@@ -262,7 +262,7 @@ Module Other
             If err <> 0 Then
                 GetErrorMsg(err, sMsg)
                 MsgBox("It fails to update Printer Firmware." & Chr(13) & "Details:" & sMsg,
-                       MsgBoxStyle.Exclamation, "XID8300i Status Monitor")
+                       MsgBoxStyle.Exclamation, STR_TITLE)
                 Exit Sub
             End If
             ' This records that this routine entered diagnostic mode, so only then is it left
@@ -291,7 +291,7 @@ Module Other
         If err <> 0 Then
             GetErrorMsg(err, sMsg)
             MsgBox("It fails to update Printer Firmware." & Chr(13) & "Details:" & sMsg,
-                   MsgBoxStyle.Exclamation, "XID8300i Status Monitor")
+                   MsgBoxStyle.Exclamation, STR_TITLE)
             ' The result of leaving diagnostic mode here is not checked. Only the update failure
             ' is reported.
             If bDiagMode Then
@@ -306,11 +306,11 @@ Module Other
                 If err <> 0 Then
                     GetErrorMsg(err, sMsg)
                     MsgBox("It fails to reboot your Printer." & Chr(13) & "Details:" & sMsg,
-                           MsgBoxStyle.Exclamation, "XID8300i Status Monitor")
+                           MsgBoxStyle.Exclamation, STR_TITLE)
                     Exit Sub
                 End If
                 ans = MsgBox("Firmware was updated correctly." & Chr(13) & "You need to reboot your printer to run new firmware." & Chr(13) & "Would you like to reboot your printer?",
-                    MsgBoxStyle.Information Or MsgBoxStyle.YesNo, "XID8300i Status Monitor")
+                    MsgBoxStyle.Information Or MsgBoxStyle.YesNo, STR_TITLE)
                 ' The new firmware runs only after the reboot. Answering No leaves the printer on
                 ' the old firmware until power is cycled.
                 If ans = DialogResult.Yes Then
@@ -319,12 +319,12 @@ Module Other
                     If err <> 0 Then
                         GetErrorMsg(err, sMsg)
                         MsgBox("It fails to reboot your Printer." & Chr(13) & "Details:" & sMsg,
-                               MsgBoxStyle.Exclamation, "XID8300i Status Monitor")
+                               MsgBoxStyle.Exclamation, STR_TITLE)
                     End If
                 End If
             Else
                 MsgBox("Firmware was updated correctly." & Chr(13) & "Turn off and on the printer power to run new firmware.",
-                       MsgBoxStyle.Information, "XID8300i Status Monitor")
+                       MsgBoxStyle.Information, STR_TITLE)
             End If
         End If
 
@@ -365,7 +365,7 @@ Module Other
         err = PutPrinterStatus()
         If err <> 0 Then
             GetErrorMsg(err, sMsg)
-            MsgBox(sMsg, MsgBoxStyle.Exclamation, "XID8300i Status Monitor")
+            MsgBox(sMsg, MsgBoxStyle.Exclamation, STR_TITLE)
         End If
 
     End Sub
